@@ -1,5 +1,4 @@
 Public Class HorizScrollBar
-    Private Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Long) As Integer
     Private m_MaxValue As Integer
 
     Private Sub HorizScrollBar_ControlAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
@@ -26,9 +25,9 @@ Public Class HorizScrollBar
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim lState As Integer
-        ' Key code 1 is the left mouse button. Zero means it is up, so ValueSet is raised once,
-        ' after the user lets go, and polling stops.
-        lState = GetAsyncKeyState(1)
+        ' Zero means the left mouse button is up, so ValueSet is raised once, after the user lets
+        ' go, and polling stops.
+        lState = Control.MouseButtons And MouseButtons.Left
         If lState = 0 Then
             Timer1.Enabled = False
             RaiseEvent ValueSet()

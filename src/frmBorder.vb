@@ -157,7 +157,7 @@ Public Class frmBorder
             ' alignment, so callers never see "TILE".
             If AlignPrefix = "TILE" Then
                 BorderImage.ReplaceBitmap(New Bitmap(TileSideSize, TileSideSize, Imaging.PixelFormat.Format32bppArgb))
-                Dim gr As Graphics = BorderImage.GetGraphicsObject(True)
+                Dim gr As Graphics = BorderImage.Graphics(True)
 
                 Dim ImageBitmap As Bitmap = Bitmap.FromFile(ExpandFilename(sf))
                 Dim xTextureBrush As New TextureBrush(ImageBitmap)

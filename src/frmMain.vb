@@ -80,6 +80,9 @@ Public Class frmMain
         ImageViewer1.CanvasSize = CtlSliderCanvasSize.Value
         ImageViewer1.CanvasStrength = CtlSliderCanvasStrength.Value
 
+        ImageViewer1.CartoonColorDepth = HorizScrollBarCartoonColDepth.ScrollValue
+        ImageViewer1.CartoonVariation = CDbl(HorizScrollCartoonVariation.ScrollValue) / CDbl(HorizScrollCartoonVariation.MaxValue)
+
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
@@ -103,7 +106,8 @@ Public Class frmMain
 
     Private Sub ContactSupportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContactSupportToolStripMenuItem.Click
 
-        Process.Start("mailto:support@mail.example?subject=Photo Finesse")
+        ' Mono's shell execute does not fall back to xdg-open here, so xdg-open is named.
+        Process.Start("xdg-open", """mailto:support@mail.example?subject=Photo Finesse""")
 
     End Sub
 
@@ -461,7 +465,7 @@ Public Class frmMain
             If frmBorder.RadioButtonImage.Checked Then
 
                 ImageViewer1.Border_IsImage = True
-                ImageViewer1.Border_Image = CType(frmBorder.BorderImage, System.Drawing.Bitmap)
+                ImageViewer1.Border_Image = frmBorder.BorderImage
                 ImageViewer1.Border_AlignPrefix = frmBorder.AlignPrefix
 
                 ImageViewer1.RefreshBorder()

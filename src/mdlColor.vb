@@ -109,7 +109,7 @@ Module mdlColor
             Exit Sub
         End If
 
-        Dim g As Graphics = xImage.Graphics
+        Dim g As Graphics = xImage.Graphics(False)
         Dim locW As Integer
         Dim locH As Integer
         Dim W As Integer = CInt(xImage.Width * WatermarkSize)

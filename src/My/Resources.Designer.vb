@@ -1,0 +1,47 @@
+Option Strict On
+Option Explicit On
+
+Namespace My.Resources
+
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(), _
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    resourceMan = New Global.System.Resources.ResourceManager("PhotoFinesse.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property canvas() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("canvas"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property hand() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("hand"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property hand_disabled() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("hand_disabled"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Watermark() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Watermark"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace

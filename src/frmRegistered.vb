@@ -1,0 +1,3 @@
+Public Class frmRegistered
+
+End Class
