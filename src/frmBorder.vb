@@ -187,7 +187,8 @@ Public Class frmBorder
         ' Thumbnail names take the form "ALIGN_CATEGORY_FILE", and the full image is looked up by
         ' CATEGORY and FILE. For example, "TL_001Wood_oak.png" maps to AppPath &
         ' "borders\001Wood\oak.png". A name with fewer than two underscores throws here.
-        Return AppPath() & "borders\" & Split(xFilename, "_")(1) & "\" & Split(xFilename, "_")(2)
+        ' FileInfo gives the real path, which Image.FromFile needs under Mono.
+        Return New IO.FileInfo(AppPath() & "borders\" & Split(xFilename, "_")(1) & "\" & Split(xFilename, "_")(2)).FullName
     End Function
 
     Private Sub CtlColorPicker1_Clicked() Handles CtlColorPicker1.Clicked

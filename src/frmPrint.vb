@@ -67,6 +67,8 @@ Public Class frmPrint
         PrintableArea = PrintDocument1.DefaultPageSettings.PrintableArea
         PaperSize = PrintDocument1.DefaultPageSettings.PaperSize
         Landscape = PrintDocument1.DefaultPageSettings.Landscape
+        ' Mono reports the printable area as empty; the whole sheet is taken instead.
+        If PrintableArea.IsEmpty Then PrintableArea = New RectangleF(0, 0, PaperSize.Width, PaperSize.Height)
         ' The code treats PaperSize as portrait, so in landscape the ratio is inverted to give
         ' width over height of the page as it is printed.
         If Landscape Then

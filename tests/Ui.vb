@@ -98,6 +98,17 @@ Public Module Ui
         Return found
     End Function
 
+    ''' <summary>Raises a protected mouse or link event on a control, as the user's hand does.</summary>
+    Public Sub Raise(ByVal target As Control, ByVal method As String, ByVal args As EventArgs)
+        target.GetType.GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {args})
+    End Sub
+
+    ''' <summary>Moves a slider to a value and lets go of it.</summary>
+    Public Sub Slide(ByVal slider As Global.PhotoFinesse.ctlSlider, ByVal value As Double)
+        slider.Value = value
+        Raise(slider.PicBoxTriangle, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+    End Sub
+
     ''' <summary>Lets the message loop run until the condition holds.</summary>
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
         Dim limit As Date = Date.UtcNow.AddSeconds(seconds)
