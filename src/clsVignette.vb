@@ -255,7 +255,9 @@ Public Class clsVignette
 
             Dim m_VignetteGraphics As Graphics = Graphics.FromImage(m_VignetteSquare)
             ' SourceCopy lets the corner's transparent pixels clear the square's rings there, so
-            ' the hard square corner is replaced by the curve.
+            ' the hard square corner is replaced by the curve. Each copy is clipped to its corner,
+            ' since Mono's SourceCopy otherwise clears the rest of the square too. Mono goes on
+            ' drawing a bitmap as it was when first drawn, so each flip is made on a fresh copy.
             m_VignetteGraphics.CompositingMode = CompositingMode.SourceCopy
             If m_WidthLine > m_HeightLine Then
                 ' Fade the corner only as far as the straight edge fades at the same depth. E.g.
@@ -269,12 +271,19 @@ Public Class clsVignette
 
             ' The corner is built for the top-right. Each flip adds to the last, so the order
             ' top-right, top-left, bottom-left, bottom-right must be kept.
+            m_VignetteGraphics.SetClip(New Rectangle(CInt(m_VignetteSquare.Width - m_Corner.Width), 0, m_Corner.Width, m_Corner.Height))
             m_VignetteGraphics.DrawImage(m_Corner, CInt(m_VignetteSquare.Width - m_Corner.Width), 0)
+            m_Corner = CType(m_Corner.Clone, Bitmap)
             m_Corner.RotateFlip(RotateFlipType.RotateNoneFlipX)
+            m_VignetteGraphics.SetClip(New Rectangle(0, 0, m_Corner.Width, m_Corner.Height))
             m_VignetteGraphics.DrawImage(m_Corner, 0, 0)
+            m_Corner = CType(m_Corner.Clone, Bitmap)
             m_Corner.RotateFlip(RotateFlipType.RotateNoneFlipY)
+            m_VignetteGraphics.SetClip(New Rectangle(0, CInt(m_VignetteSquare.Height - m_Corner.Height), m_Corner.Width, m_Corner.Height))
             m_VignetteGraphics.DrawImage(m_Corner, 0, CInt(m_VignetteSquare.Height - m_Corner.Height))
+            m_Corner = CType(m_Corner.Clone, Bitmap)
             m_Corner.RotateFlip(RotateFlipType.RotateNoneFlipX)
+            m_VignetteGraphics.SetClip(New Rectangle(CInt(m_VignetteSquare.Width - m_Corner.Width), CInt(m_VignetteSquare.Height - m_Corner.Height), m_Corner.Width, m_Corner.Height))
             m_VignetteGraphics.DrawImage(m_Corner, CInt(m_VignetteSquare.Width - m_Corner.Width), CInt(m_VignetteSquare.Height - m_Corner.Height))
             m_VignetteGraphics.Dispose()
             m_Corner.Dispose()

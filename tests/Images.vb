@@ -37,6 +37,16 @@ Public Module Images
         Return bmp.GetPixel(CInt((bmp.Width - 1) * fx), CInt((bmp.Height - 1) * fy))
     End Function
 
+    Public Function Differ(ByVal a As Bitmap, ByVal b As Bitmap) As Boolean
+        If a.Size <> b.Size Then Return True
+        For x As Integer = 0 To a.Width - 1 Step 2
+            For y As Integer = 0 To a.Height - 1 Step 2
+                If a.GetPixel(x, y) <> b.GetPixel(x, y) Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
     ''' <summary>Opens a photo through the toolbar's Open button and the file dialog.</summary>
     Public Sub OpenPhoto(ByVal main As Global.PhotoFinesse.frmMain, ByVal path As String)
         Ui.AnswerFile(path)
