@@ -37,11 +37,14 @@ Public Module Images
         Return bmp.GetPixel(CInt((bmp.Width - 1) * fx), CInt((bmp.Height - 1) * fy))
     End Function
 
+    ''' <summary>True when the two pictures differ by more than the edge pixels that each redraw
+    ''' blends a little further.</summary>
     Public Function Differ(ByVal a As Bitmap, ByVal b As Bitmap) As Boolean
         If a.Size <> b.Size Then Return True
         For x As Integer = 0 To a.Width - 1 Step 2
             For y As Integer = 0 To a.Height - 1 Step 2
-                If a.GetPixel(x, y) <> b.GetPixel(x, y) Then Return True
+                Dim p = a.GetPixel(x, y), q = b.GetPixel(x, y)
+                If Math.Abs(CInt(p.R) - q.R) > 8 Or Math.Abs(CInt(p.G) - q.G) > 8 Or Math.Abs(CInt(p.B) - q.B) > 8 Then Return True
             Next
         Next
         Return False

@@ -109,6 +109,13 @@ Public Module Ui
         Raise(slider.PicBoxTriangle, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
     End Sub
 
+    ''' <summary>Drags a slider's thumb by some pixels and lets go of it.</summary>
+    Public Sub Drag(ByVal slider As Global.PhotoFinesse.ctlSlider, ByVal pixels As Integer)
+        Raise(slider.PicBoxTriangle, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Raise(slider.PicBoxTriangle, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, pixels, 0, 0))
+        Raise(slider.PicBoxTriangle, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, pixels, 0, 0))
+    End Sub
+
     ''' <summary>Lets the message loop run until the condition holds.</summary>
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
         Dim limit As Date = Date.UtcNow.AddSeconds(seconds)
