@@ -51,7 +51,15 @@ Public Module Ui
                          done.Set()
                      End Try
                  End Sub)
-        If Not done.Wait(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The UI work did not finish")
+        If Not done.Wait(TimeSpan.FromMinutes(1)) Then
+            ' Closes the dialogs left waiting, so that the UI thread is free for the next test.
+            Console.Error.WriteLine("Open forms: " & String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.Name & "/" & f.Text & "/" & f.Visible)))
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If f.Modal Then f.BeginInvoke(New Action(AddressOf f.Close))
+            Next
+            done.Wait(TimeSpan.FromSeconds(20))
+            Throw New TimeoutException("The UI work did not finish")
+        End If
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
@@ -76,6 +84,12 @@ Public Module Ui
         Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(
             Function(f) f.GetType.Name = "DialogForm",
             Sub(f)
+                ' Mono's dialog may still be filling itself in, so it is given a moment first.
+                Dim limit As Date = Date.UtcNow.AddMilliseconds(300)
+                Do While Date.UtcNow < limit
+                    Application.DoEvents()
+                    Thread.Sleep(10)
+                Loop
                 If path Is Nothing Then
                     Click(f, "Cancel")
                 Else
