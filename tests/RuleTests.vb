@@ -107,4 +107,28 @@ Public Class RuleTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BorderTakesItsShareOfTheFrameAndTheFullSizePictureKeepsTheMaster()
+        Ui.Run(Sub()
+                   Dim main = Ui.OpenMain()
+                   Images.OpenPhoto(main, Images.WritePhoto("full.png", 300, 200))
+                   Dim viewer = main.ImageViewer1
+                   Dim plain = viewer.GetFullSizeImage(0, 0)
+                   Assert.Equal(New Size(300, 200), plain.Bitmap.Size)
+                   main.CheckBoxBorder.Checked = True
+                   Ui.Slide(main.CtlSliderBorderWidth, 0.5)
+                   ' Half the slider gives 0.2: the border on each side, y, makes the picture
+                   ' 80 percent of (width + y) x (height + y).
+                   Dim w = viewer.PictureBox1.Width, h = viewer.PictureBox1.Height
+                   Dim y = (viewer.OverallImageWidth - w) / 2
+                   Assert.Equal(y, (viewer.OverallImageHeight - h) / 2, 0)
+                   Assert.InRange(w * h / ((w + y) * (h + y)), 0.78, 0.82)
+                   Dim framed = viewer.GetFullSizeImage(0, 0)
+                   Assert.Equal(viewer.OverallImageWidth / viewer.OverallImageHeight, framed.Width / framed.Height, 1)
+                   Assert.True(framed.Width > 300)
+                   Dim preview = viewer.GetFullSizeImage(120, 120)
+                   Assert.True(preview.Width >= 120 And preview.Height >= 120 And preview.Width < 300)
+               End Sub)
+    End Sub
+
 End Class
