@@ -10,11 +10,11 @@ Public Class BorderTests
     End Function
 
     ''' <summary>Chooses a border in the Change dialog: a list picture by its alignment, or a
-    ''' custom picture from a file.</summary>
-    Private Shared Sub ChooseBorder(ByVal main As Global.PhotoFinesse.frmMain, ByVal choose As Action(Of Global.PhotoFinesse.frmBorder))
+    ''' custom picture from a file; then confirms it, or cancels.</summary>
+    Private Shared Sub ChooseBorder(ByVal main As Global.PhotoFinesse.frmMain, ByVal choose As Action(Of Global.PhotoFinesse.frmBorder), Optional ByVal cancel As Boolean = False)
         Ui.Answer(Of Global.PhotoFinesse.frmBorder)(Sub(f)
                                                         choose(f)
-                                                        f.cmdOK.PerformClick()
+                                                        If cancel Then f.cmdCancel.PerformClick() Else f.cmdOK.PerformClick()
                                                     End Sub)
         Ui.Raise(main.LinkBorder, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(main.LinkBorder.Links(0)))
     End Sub
@@ -80,11 +80,7 @@ Public Class BorderTests
                    Dim after = Images.Shown(main)
                    Assert.True(Images.Differ(before, after))
 
-                   Ui.Answer(Of Global.PhotoFinesse.frmBorder)(Sub(f)
-                                                                   ListPicture(f, "MC")
-                                                                   f.cmdCancel.PerformClick()
-                                                               End Sub)
-                   Ui.Raise(main.LinkBorder, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(main.LinkBorder.Links(0)))
+                   ChooseBorder(main, Sub(f) ListPicture(f, "MC"), cancel:=True)
                    Assert.Equal(Color.FromArgb(40, 40, 200).ToArgb, BorderCorner(main).ToArgb)
 
                    Dim saved = Images.TempPath("bordered.png")

@@ -8,8 +8,7 @@ Public Module Images
     ''' <summary>A photo with a red left half and a blue right half, and a green square in the
     ''' middle, saved in the given format.</summary>
     Public Function WritePhoto(ByVal name As String, ByVal width As Integer, ByVal height As Integer, Optional ByVal format As ImageFormat = Nothing) As String
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "pf-tests", name)
-        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
+        Dim path As String = TempPath(name)
         Using bmp As New Bitmap(width, height)
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.FillRectangle(New SolidBrush(Color.FromArgb(200, 60, 40)), 0, 0, width \ 2, height)

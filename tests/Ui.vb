@@ -63,26 +63,27 @@ Public Module Ui
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
+    Private Sub AddAnswer(ByVal matches As Func(Of Form, Boolean), ByVal handler As Action(Of Form))
+        Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(matches, handler))
+    End Sub
+
     ''' <summary>Answers the next modal form of type T that opens.</summary>
     Public Sub Answer(Of T As Form)(ByVal handler As Action(Of T))
-        Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(
-            Function(f) TypeOf f Is T, Sub(f) handler(DirectCast(f, T))))
+        AddAnswer(Function(f) TypeOf f Is T, Sub(f) handler(DirectCast(f, T)))
     End Sub
 
     ''' <summary>Answers the next message box by its button, handing its text to check.</summary>
     Public Sub AnswerMessage(ByVal button As String, Optional ByVal check As Action(Of String) = Nothing)
-        Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(
-            Function(f) f.GetType.Name = "MessageBoxForm",
+        AddAnswer(Function(f) f.GetType.Name = "MessageBoxForm",
             Sub(f)
                 If check IsNot Nothing Then check(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 Click(f, button)
-            End Sub))
+            End Sub)
     End Sub
 
     ''' <summary>Answers the next file dialog with a path, or cancels it when path is Nothing.</summary>
     Public Sub AnswerFile(ByVal path As String)
-        Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(
-            Function(f) f.GetType.Name = "DialogForm",
+        AddAnswer(Function(f) f.GetType.Name = "DialogForm",
             Sub(f)
                 ' Mono's dialog may still be filling itself in, so it is given a moment first.
                 Dim limit As Date = Date.UtcNow.AddMilliseconds(300)
@@ -96,7 +97,7 @@ Public Module Ui
                     Find(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
                     Click(f, "Open", "Save")
                 End If
-            End Sub))
+            End Sub)
     End Sub
 
     Public Sub Click(ByVal f As Control, ByVal ParamArray texts As String())

@@ -37,7 +37,8 @@ Public Class UpdateTests
                                                                        f.cmdClose.PerformClick()
                                                                    End Sub)
                        main.ToolStripUpdate.PerformClick()
-                       Ui.WaitFor(Function() IO.File.Exists(Environment.GetEnvironmentVariable("XDG_OPEN_LOG")) AndAlso IO.File.ReadAllText(Environment.GetEnvironmentVariable("XDG_OPEN_LOG")).Contains("http://www.examplevendor.example"))
+                       Dim log As String = Environment.GetEnvironmentVariable("XDG_OPEN_LOG")
+                       Ui.WaitFor(Function() IO.File.Exists(log) AndAlso IO.File.ReadAllText(log).Contains("http://www.examplevendor.example"))
                    End Sub)
         Finally
             server.Kill()
