@@ -40,7 +40,7 @@ Public Class CropZoomTests
     End Sub
 
     <Fact>
-    Public Sub ResizingLaysTheWindowOutAgainAndRedrawsThePicture()
+    Public Sub ResizingAndMaximisingLayTheWindowOutAgainAndRedrawThePicture()
         Ui.Run(Sub()
                    Dim main = Ui.OpenMain()
                    Images.OpenPhoto(main, Images.WritePhoto("resize.png", 300, 200))
@@ -53,6 +53,14 @@ Public Class CropZoomTests
                    Assert.Equal(main.TabControl1.Top - 10, main.ImageViewer1.Bottom)
                    Assert.Equal(PictureBoxSizeMode.Normal, main.ImageViewer1.PictureBox1.SizeMode)
                    Assert.True(Images.Shown(main).Width > small)
+                   ' Maximising and restoring raise no ResizeBegin or ResizeEnd; TimerResize redraws.
+                   For Each state In {FormWindowState.Maximized, FormWindowState.Normal}
+                       Dim before = Images.Shown(main).Width
+                       main.WindowState = state
+                       Ui.WaitFor(Function() main.WindowState = state AndAlso Not main.TimerResize.Enabled AndAlso Images.Shown(main).Width <> before)
+                       Assert.Equal(main.ClientRectangle.Width - 2 * main.ImageViewer1.Left, main.ImageViewer1.Width)
+                       Assert.Equal(PictureBoxSizeMode.Normal, main.ImageViewer1.PictureBox1.SizeMode)
+                   Next
                End Sub)
     End Sub
 
