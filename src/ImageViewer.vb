@@ -489,7 +489,7 @@ Public Class ImageViewer
         'Uses the Quadratic Equation to resolve x, where x is the border size
 
         Return -((Math.Sqrt((4 * BigWidth * BigHeight * (1 - BorderPerc) + BigHeight ^ 2 - _
-        2 * BigWidth * BigHeight + BigWidth ^ 2) - (BigHeight + BigWidth))) / 2)
+        2 * BigWidth * BigHeight + BigWidth ^ 2)) - (BigHeight + BigWidth)) / 2)
     End Function
 
     Private Sub SetCursor()

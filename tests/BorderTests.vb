@@ -65,6 +65,20 @@ Public Class BorderTests
     End Sub
 
     <Fact>
+    Public Sub ASizeRatioChoiceKeepsTheBorderInsideTheFrame()
+        Ui.Run(Sub()
+                   Dim main = OpenWithBorder()
+                   main.ComboBoxRatio.SelectedIndex = 1
+                   Dim viewer = main.ImageViewer1
+                   Dim side = (viewer.OverallImageWidth - viewer.PictureBox1.Width) / 2
+                   Assert.True(side > 0)
+                   Assert.Equal(side, (viewer.OverallImageHeight - viewer.PictureBox1.Height) / 2)
+                   Assert.Equal(side, viewer.PictureBox1.Left)
+                   Assert.Equal(Color.White.ToArgb, BorderCorner(main).ToArgb)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SlidersChangeTheBorderCancelKeepsItAndSavingCarriesIt()
         Ui.Run(Sub()
                    Dim main = OpenWithBorder()
