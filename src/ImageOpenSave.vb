@@ -44,11 +44,16 @@ Public Class ImageOpenSave
                 If BytesRead = 0 Then Exit Do
                 MS.Write(Data, 0, BytesRead)
             Loop
-            QuickImage = Bitmap.FromStream(MS)
-            MS.Close()
-            MS.Dispose()
-            FS.Close()
-            FS.Dispose()
+            ' Decoding reads from the stream's position, so it starts again at the beginning.
+            MS.Position = 0
+            Try
+                QuickImage = Bitmap.FromStream(MS)
+            Finally
+                MS.Close()
+                MS.Dispose()
+                FS.Close()
+                FS.Dispose()
+            End Try
             ' Callers still holding the previous Image must not use it after this.
             If Not Image Is Nothing Then
                 Image.Dispose()
@@ -132,14 +137,17 @@ Public Class ImageOpenSave
         ' png or gif, including .jpeg, is written as JPEG.
         If SaveFileName.ToLower.EndsWith("png") Then
             QuickImage.Save(SaveFileName, Imaging.ImageFormat.Png)
+            QuickImage.Dispose()
             HasChanged = False
             Return True
         ElseIf SaveFileName.ToLower.EndsWith("gif") Then
             QuickImage.Save(SaveFileName, Imaging.ImageFormat.Gif)
+            QuickImage.Dispose()
             HasChanged = False
             Return True
         Else
             QuickImage.Save(SaveFileName, Imaging.ImageFormat.Jpeg)
+            QuickImage.Dispose()
             HasChanged = False
             Return True
         End If

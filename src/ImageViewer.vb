@@ -341,6 +341,7 @@ Public Class ImageViewer
         Else
             Panel1.BackgroundImage = Nothing
             Panel1.BackColor = Border_Color
+            Vignette.VignetteColor = Border_Color
         End If
         DrawImage()
     End Sub
@@ -448,6 +449,7 @@ Public Class ImageViewer
         MyFromRectY, DisplayWidth, DisplayHeight))
 
         g.FillRectangle(MyBrush, 0, 0, DisplayWidth, DisplayHeight)
+        MyBrush.Dispose()
         ' The vignette is drawn over the picture only when a border is on, and the watermark is
         ' added only when there is no border.
         If m_Border Then
@@ -785,6 +787,7 @@ Public Class ImageViewer
                 IntermedPixMap.Height)
                 tmpImageG.DrawImage(IntermedPixMap.Bitmap, DstRect, SmSrcRect, _
                 GraphicsUnit.Pixel)
+                IntermedPixMap.DisposeBitmap()
                 'Put the watermark in if there is no border
                 If m_Border = False Then AddWatermark(ExpPixMap)
                 tmpImageG.Dispose()
@@ -902,6 +905,7 @@ Public Class ImageViewer
                 IntermedPixMap.Height)
                 tmpImageG.DrawImage(IntermedPixMap.Bitmap, DstRect, SmSrcRect, _
                 GraphicsUnit.Pixel)
+                IntermedPixMap.DisposeBitmap()
 
                 'Put watermark in if there is no border
                 If m_Border = False Then AddWatermark(ExpPixMap)

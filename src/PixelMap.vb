@@ -35,6 +35,7 @@ Public Class PixelMap
             Dim BitmapLength As Integer
             Dim rect As Rectangle
 
+            m_PixAccessEnabled = Value
             If Value = True Then
                 rect = New Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height)
                 m_BitmapData = m_Bitmap.LockBits(rect, ImageLockMode.ReadWrite, m_Bitmap.PixelFormat)
@@ -582,7 +583,9 @@ Public Class PixelMap
             NewWidth = NewHeight * Ratio
         End If
 
-        Canvas = New PixelMap(CType(My.Resources.canvas.Clone, Bitmap))
+        Dim CanvasTexture As Bitmap = My.Resources.canvas
+        Canvas = New PixelMap(CType(CanvasTexture.Clone, Bitmap))
+        CanvasTexture.Dispose()
 
         Canvas.PixelAccessEnabled = True
 
@@ -604,6 +607,7 @@ Public Class PixelMap
         DrawArea.FillRectangle(TB, 0, 0, NewBitmap.Width, NewBitmap.Height)
         DrawArea.Dispose()
         TB.Dispose()
+        Canvas.DisposeBitmap()
 
         SourceRect = New Rectangle(0, 0, NewBitmap.Width, NewBitmap.Height)
         DestRect = New Rectangle(0, 0, Width, Height)

@@ -126,7 +126,8 @@ Public Class clsVignette
             ' TopX runs from 0 at full opacity to VignetteWidth at FinishOpacity, so each step
             ' moves the curve inward as it fades. E.g. VignetteWidth 60, FinishOpacity 0, alpha
             ' 128: TopX = 60 - (128 / 255) * 60, about 29.9.
-            TopX = VignetteWidth - ((m_Opac - FinishOpacity) / (255 - FinishOpacity)) * VignetteWidth
+            ' A corner with no fade (FinishOpacity 255) takes the one step at TopX 0.
+            TopX = VignetteWidth - ((m_Opac - FinishOpacity) / Max(255 - FinishOpacity, 1)) * VignetteWidth
             For xx = 0 To m_Width - 1 Step 1
                 yy = GetYvalue(xx, m_Width - TopX - 1, TopX - 0, m_Height - 1)
                 If xx < 0 Then
@@ -155,6 +156,7 @@ Public Class clsVignette
             Next
         Next
         m_VignetteGraphics.Dispose()
+        m_FillPen.Dispose()
         ReDim Yset(0)
         m_PixelMap.PixelAccessEnabled = False
     End Function
@@ -199,6 +201,7 @@ Public Class clsVignette
                   GetSquareVignette.Width - 1 - 2 * TopX, GetSquareVignette.Height - 1 - 2 * TopX)
         Next
         m_VignetteGraphics.Dispose()
+        m_FillPen.Dispose()
 
     End Function
 

@@ -135,10 +135,12 @@ Public Class ctlSlider
         Dim xBrush As New Drawing2D.LinearGradientBrush(New PointF(0, CInt(bmP.Height / 2)), New PointF(bmP.Width, CInt(bmP.Height / 2)), xFromColor, xToColor)
         gr = Graphics.FromImage(bmP)
         gr.FillRectangle(xBrush, 0, 0, bmP.Width, bmP.Height)
+        xBrush.Dispose()
         If c_StickyMiddle Then
             gr.DrawLine(Pens.Black, CSng(bmP.Width / 2), 0, CSng(bmP.Width / 2), bmP.Height)
         End If
         gr.Dispose()
+        If PicBoxRange.Image IsNot Nothing Then PicBoxRange.Image.Dispose()
         PicBoxRange.Image = bmP
     End Sub
 
@@ -160,6 +162,7 @@ Public Class ctlSlider
             gr.DrawLine(Pens.Black, CSng(bmP.Width / 2), 0, CSng(bmP.Width / 2), bmP.Height)
         End If
         gr.Dispose()
+        If PicBoxRange.Image IsNot Nothing Then PicBoxRange.Image.Dispose()
         PicBoxRange.Image = bmP
     End Sub
 
@@ -188,6 +191,7 @@ Public Class ctlSlider
             y = y - 1
         Loop
         grTrian.Dispose()
+        If PicBoxTriangle.Image IsNot Nothing Then PicBoxTriangle.Image.Dispose()
         PicBoxTriangle.Image = bmpTriangle
     End Sub
 
@@ -278,6 +282,10 @@ Public Class ctlSlider
                     DrawTriangle(Pens.Blue)
                     PicBoxTriangle.Left = NewPos
                     Stuck = True
+                    If c_Value <> 0.5 Then
+                        c_Value = 0.5
+                        RaiseEvent ValueChanged()
+                    End If
                 End If
             End If
         End If

@@ -34,6 +34,8 @@ Public Class frmBorder
                 Else
                     cmdOK.Enabled = False
                 End If
+            Else
+                cmdOK.Enabled = ListView1.SelectedIndices.Count = 1
             End If
         End If
         DontScrollToItem = False
@@ -164,6 +166,8 @@ Public Class frmBorder
                 gr.FillRectangle(xTextureBrush, 0, 0, BorderImage.Width, BorderImage.Height)
                 ' Clean up
                 gr.Dispose()
+                xTextureBrush.Dispose()
+                ImageBitmap.Dispose()
                 AlignPrefix = "TL"
             Else
                 Me.BorderImage.ReplaceBitmap(Image.FromFile(ExpandFilename(sf)))

@@ -808,15 +808,15 @@ Public Class frmMain
         TabControl1.Enabled = False
         ImageViewer1.Enabled = False
 
-        Dim Seconds As Integer
+        Dim Seconds As Date
 
-        ' Target is milliseconds since midnight plus 10. For example, 10:00:00.500 gives 36000500
-        ' + 10 = 36000510.
-        Seconds = Now.Hour * 3600000 + Now.Minute * 60000 + Now.Second * 1000 + Now.Millisecond + 10
+        ' Target is 10 milliseconds from now, as a date and time, so that it still passes when
+        ' midnight falls in between. For example, 10:00:00.500 gives 10:00:00.510.
+        Seconds = Now.AddMilliseconds(10)
 
         ' Pumps messages for about 10 ms so the cleared status label, wait cursor and disabled
         ' controls are painted before the update blocks the UI thread.
-        Do While (Now.Hour * 3600000 + Now.Minute * 60000 + Now.Second * 1000 + Now.Millisecond < Seconds)
+        Do While (Now < Seconds)
 
             Application.DoEvents()
 
@@ -1006,6 +1006,7 @@ Public Class frmMain
             Catch ex As Exception
 
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Unable to print")
+                StatusBarText = ""
 
             End Try
 

@@ -92,6 +92,7 @@ Public Class frmPrint
             ElseIf ComboBoxUnit.Text.ToLower.StartsWith("inch") Then
                 ComboBoxUnit.Text = ComboBoxUnit.Items(1)
                 SetUpDownMinMax()
+                DontUpdateUpDownControls = True
                 If (CustomSizeWidth <= NumericUpDownWidth.Maximum) And _
                         (CustomSizeHeight <= NumericUpDownHeight.Maximum) Then
                     NumericUpDownWidth.Value = CustomSizeWidth
@@ -100,6 +101,7 @@ Public Class frmPrint
                 Else
                     ComboBoxUnit.Text = ComboBoxUnit.Items(0)
                     SetUpDownMinMax()
+                    DontUpdateUpDownControls = True
                 End If
             End If
         End If
@@ -118,7 +120,7 @@ Public Class frmPrint
         NewHeight = NewWidth / ImgAspectRatio
         If NewHeight < Panel1.Height Then
             NewHeight = Panel1.Height
-            NewWidth = NewHeight * PageAspectRatio
+            NewWidth = NewHeight * ImgAspectRatio
         End If
         ' A reduced copy, so that preview redraws do not rescale the full-size image each time.
         SmallImg = PrintImage.RedrawAtNewSize(NewWidth, NewHeight, True).Bitmap
@@ -326,6 +328,8 @@ Public Class frmPrint
         If CheckBoxOutline.Checked Then
             g.DrawRectangle(Pens.Black, TargetLeft, TargetTop, TargetWidth, TargetHeight)
         End If
+        g.Dispose()
+        BgBrush.Dispose()
 
         ' Panel and group box shrink to the preview's height.
         PictureBox1.Width = PreviewImage.Width
@@ -341,6 +345,7 @@ Public Class frmPrint
         Dim PPDialog As New PrintPreviewDialog()
         PPDialog.Document = PrintDocument1
         PPDialog.ShowDialog()
+        PPDialog.Dispose()
     End Sub
 
     Private Sub cmdChangePrinter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChangePrinter.Click

@@ -36,6 +36,8 @@ Module mdlVersionCheck
             RetVal = RetVal & "> " & Line
             Line = xReader.ReadLine
         End While
+        xReader.Close()
+        WC.Dispose()
         Return RetVal
     End Function
 

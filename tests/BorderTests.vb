@@ -36,6 +36,9 @@ Public Class BorderTests
         Ui.Run(Sub()
                    Dim main = OpenWithBorder()
                    ChooseBorder(main, Sub(f)
+                                          ' A press on the list's empty space picks Image with no picture, so OK is off.
+                                          Ui.Raise(f.ListView1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                                          Assert.False(f.cmdOK.Enabled)
                                           f.CtlColorPicker1.ColorDialog1.Color = Color.FromArgb(0, 255, 0)
                                           Ui.Answer(Of Form)(Sub(d) Ui.Click(d, "OK"))
                                           f.CtlColorPicker1.cmdColor.PerformClick()
@@ -93,6 +96,9 @@ Public Class BorderTests
                    Ui.Slide(main.CtlSliderBorderCurve, 0.6)
                    Dim after = Images.Shown(main)
                    Assert.True(Images.Differ(before, after))
+                   ' So little curve that the corner has no depth still draws.
+                   Ui.Slide(main.CtlSliderBorderCurve, 0.001)
+                   Assert.True(Images.Differ(after, Images.Shown(main)))
 
                    ChooseBorder(main, Sub(f) ListPicture(f, "MC"), cancel:=True)
                    Assert.Equal(Color.FromArgb(40, 40, 200).ToArgb, BorderCorner(main).ToArgb)

@@ -83,6 +83,10 @@ Public Class EffectsTests
                    Dim contrast = Images.Pixel(Images.Shown(main), 0.1, 0.1)
                    Assert.True(contrast.R > 200 And contrast.G < 60)
                    Ui.Slide(main.CtlSliderContrast, 0.5)
+                   ' Dragged back to within a pixel of the middle, the thumb snaps to it, and so does the value.
+                   Ui.Drag(main.CtlSliderContrast, 40)
+                   Ui.Drag(main.CtlSliderContrast, -39)
+                   Assert.Equal(0.5, main.CtlSliderContrast.Value)
                    Assert.False(Images.Differ(plain, Images.Shown(main)))
                End Sub)
     End Sub

@@ -43,14 +43,28 @@ Public Class PrintTests
         Ui.Run(Sub()
                    Dim main = Ui.OpenMain()
                    Images.OpenPhoto(main, Images.WritePhoto("print2.png", 300, 200))
+                   ' Too tall for the page in inches, the custom size is given in cm.
+                   Ui.Answer(Of Global.PhotoFinesse.frmRatio)(Sub(f)
+                                                                  f.NumericUpDownWidth.Value = 15
+                                                                  f.NumericUpDownHeight.Value = 20
+                                                                  f.cmdOK.PerformClick()
+                                                              End Sub)
+                   main.ComboBoxRatio.SelectedItem = "Custom Size"
+                   Dim size As String = ""
+                   Ui.Answer(Of Global.PhotoFinesse.frmPrint)(Sub(f)
+                                                                  size = f.NumericUpDownWidth.Value & " x " & f.NumericUpDownHeight.Value & " " & f.ComboBoxUnit.Text
+                                                                  Assert.Equal(787, f.PrintImageHeight())
+                                                                  f.cmdCancel.PerformClick()
+                                                              End Sub)
+                   main.PrintToolStripMenuItem.PerformClick()
+                   Assert.Equal("15 x 20 Cm", size)
                    Ui.Answer(Of Global.PhotoFinesse.frmRatio)(Sub(f)
                                                                   f.NumericUpDownWidth.Value = 6
                                                                   f.NumericUpDownHeight.Value = 4
                                                                   f.cmdOK.PerformClick()
                                                               End Sub)
-                   main.ComboBoxRatio.SelectedItem = "Custom Size"
+                   main.ComboBoxRatio.SelectedItem = "Change Custom Size"
                    Dim before = PdfCount()
-                   Dim size As String = ""
                    Ui.Answer(Of Global.PhotoFinesse.frmPrint)(Sub(f)
                                                                   size = f.NumericUpDownWidth.Value & " x " & f.NumericUpDownHeight.Value
                                                                   f.cmdCancel.PerformClick()
