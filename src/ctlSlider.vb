@@ -264,7 +264,7 @@ Public Class ctlSlider
             ' pixels of the middle are ignored.
             If StickyMiddle = False Or Stuck = False Or NewPos > PicBoxRange.Width / 2 + StickGap Or NewPos < PicBoxRange.Width / 2 - StickGap Then
                 PicBoxTriangle.Left = NewPos
-                NewValue = CDbl(NewPos) / CDbl(MaxPos)
+                NewValue = NewPos / MaxPos
                 If NewValue <> c_Value Then
                     c_Value = NewValue
                     RaiseEvent ValueChanged()

@@ -81,7 +81,7 @@ Public Class frmMain
         ImageViewer1.CanvasStrength = CtlSliderCanvasStrength.Value
 
         ImageViewer1.CartoonColorDepth = HorizScrollBarCartoonColDepth.ScrollValue
-        ImageViewer1.CartoonVariation = CDbl(HorizScrollCartoonVariation.ScrollValue) / CDbl(HorizScrollCartoonVariation.MaxValue)
+        ImageViewer1.CartoonVariation = HorizScrollCartoonVariation.ScrollValue / HorizScrollCartoonVariation.MaxValue
 
     End Sub
 
@@ -403,7 +403,7 @@ Public Class frmMain
 
             ' Swaps the original proportions. For example, a 3000 x 2000 image gives 2000 / 3000 ≈
             ' 0.667. With no image open the ratio is left unchanged.
-            ImageViewer1.AspectRatio = CDbl(OpenSave.Image.Height) / CDbl(OpenSave.Image.Width)
+            ImageViewer1.AspectRatio = OpenSave.Image.Height / OpenSave.Image.Width
 
         ElseIf OpenSave.Image Is Nothing Then
             ' do nothing
@@ -436,7 +436,7 @@ Public Class frmMain
             If frmBorder.RadioButtonImage.Checked Then
 
                 ImageViewer1.Panel1.BackColor = Me.BackColor
-                PanelBorder.BackgroundImage = CType(frmBorder.ThumbnailImage, System.Drawing.Bitmap)
+                PanelBorder.BackgroundImage = frmBorder.ThumbnailImage
 
 
             ElseIf frmBorder.RadioButtonPlain.Checked Then
@@ -447,7 +447,7 @@ Public Class frmMain
             Else
 
                 ImageViewer1.Panel1.BackColor = Me.BackColor
-                PanelBorder.BackgroundImage = CType(frmBorder.CustomThumbnail.Bitmap, System.Drawing.Bitmap)
+                PanelBorder.BackgroundImage = frmBorder.CustomThumbnail.Bitmap
 
             End If
 
@@ -808,15 +808,15 @@ Public Class frmMain
         TabControl1.Enabled = False
         ImageViewer1.Enabled = False
 
-        Dim Seconds As Date
+        Dim WaitUntil As Date
 
         ' Target is 10 milliseconds from now, as a date and time, so that it still passes when
         ' midnight falls in between. For example, 10:00:00.500 gives 10:00:00.510.
-        Seconds = Now.AddMilliseconds(10)
+        WaitUntil = Now.AddMilliseconds(10)
 
         ' Pumps messages for about 10 ms so the cleared status label, wait cursor and disabled
         ' controls are painted before the update blocks the UI thread.
-        Do While (Now < Seconds)
+        Do While (Now < WaitUntil)
 
             Application.DoEvents()
 
@@ -874,7 +874,7 @@ Public Class frmMain
         StartWait()
 
         ' Normalises the scroll value to 0..1. For example, 5 of a MaxValue of 20 gives 0.25.
-        ImageViewer1.CartoonVariation = CDbl(HorizScrollCartoonVariation.ScrollValue) / CDbl(HorizScrollCartoonVariation.MaxValue)
+        ImageViewer1.CartoonVariation = HorizScrollCartoonVariation.ScrollValue / HorizScrollCartoonVariation.MaxValue
 
         FinishWait()
 
@@ -1150,7 +1150,7 @@ Public Class frmMain
         Me.FrmMainLoaded = True
 
         ' Only looks for updates once 21 or more days have passed since installation.
-        If DaysSinceInstallation() >= 21 Then
+        If DaysSinceInstallation() >= DaysBeforeVersionCheck Then
 
             Dim UpdateText As String
             UpdateText = GetUpdateText()
