@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports System
 Imports System.IO
-Imports System.Object
 Imports Microsoft.VisualBasic
 
 Module mdlVersionCheck
@@ -47,8 +46,7 @@ Module mdlVersionCheck
     ''' </summary>
     Public Function DaysSinceInstallation() As Integer
         Dim Info As New IO.FileInfo(Application.ExecutablePath)
-        Dim TS As TimeSpan = New TimeSpan
-        TS = Now.Subtract(Info.CreationTime)
+        Dim TS As TimeSpan = Now.Subtract(Info.CreationTime)
         If TS.TotalDays < 0 Then Return 0
         Return CInt(TS.TotalDays)
     End Function
