@@ -186,45 +186,45 @@ Public Class frmPrint
 
     Private Sub SetUpDownMinMax()
         'Set min/max of up/down controls, according to printer size and unit chosen
-        Dim NewMax As Decimal
-        Dim NewHeight As Decimal
-        Dim NewWidth As Decimal
+        Dim MaxWidth As Decimal
+        Dim PageWidth As Decimal
+        Dim PageHeight As Decimal
         If Landscape Then
-            NewHeight = PrintableArea.Height
-            NewWidth = PrintableArea.Width
+            PageWidth = PrintableArea.Height
+            PageHeight = PrintableArea.Width
         Else
-            NewHeight = PrintableArea.Width
-            NewWidth = PrintableArea.Height
+            PageWidth = PrintableArea.Width
+            PageHeight = PrintableArea.Height
         End If
 
         ' Shrink whichever side is too long for the image ratio. For example, 1000 by 750 with
         ' ratio 2: 750 > 1000 / 2, so that side becomes 500.
-        If NewWidth > NewHeight / ImgAspectRatio Then
-            NewWidth = Math.Floor(NewHeight / ImgAspectRatio)
-        ElseIf NewHeight > NewWidth * ImgAspectRatio Then
-            NewHeight = Math.Floor(NewWidth * ImgAspectRatio)
+        If PageHeight > PageWidth / ImgAspectRatio Then
+            PageHeight = Math.Floor(PageWidth / ImgAspectRatio)
+        ElseIf PageWidth > PageHeight * ImgAspectRatio Then
+            PageWidth = Math.Floor(PageHeight * ImgAspectRatio)
         End If
 
         If ComboBoxUnit.Text.ToLower = "cm" Then
-            NewHeight *= 2.54
-            NewWidth *= 2.54
+            PageWidth *= 2.54
+            PageHeight *= 2.54
         End If
 
         'Divide by 10 twice so that decimal place is only between cm and mm
-        NewMax = Math.Floor(NewHeight / 10) / 10
-        Dim NewMin As Decimal = Math.Floor(NewWidth / 10) / 10
+        MaxWidth = Math.Floor(PageWidth / 10) / 10
+        Dim MaxHeight As Decimal = Math.Floor(PageHeight / 10) / 10
 
         ' Clamp the current values without letting each box rewrite the other.
         DontUpdateUpDownControls = True
-        If NumericUpDownWidth.Value > NewMax Then
-            NumericUpDownWidth.Value = NewMax
+        If NumericUpDownWidth.Value > MaxWidth Then
+            NumericUpDownWidth.Value = MaxWidth
         End If
-        NumericUpDownWidth.Maximum = NewMax
+        NumericUpDownWidth.Maximum = MaxWidth
 
-        If NumericUpDownHeight.Value > NewMin Then
-            NumericUpDownHeight.Value = NewMin
+        If NumericUpDownHeight.Value > MaxHeight Then
+            NumericUpDownHeight.Value = MaxHeight
         End If
-        NumericUpDownHeight.Maximum = NewMin
+        NumericUpDownHeight.Maximum = MaxHeight
 
         If ImgAspectRatio > 0 Then
             ' The width minimum follows the ratio, so at the smallest size both boxes stay in
