@@ -5,7 +5,6 @@ Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D
 Imports System.Math
-Imports System.GC
 
 Public Class clsVignette
 
@@ -14,8 +13,8 @@ Public Class clsVignette
     Private m_VignetteWidth As Integer
     Private m_VignetteHeight As Integer
     Private m_VignetteColor As Color
-    Private m_vThickness As Double
-    Private m_Curved As Double
+    Private m_Thickness As Double
+    Private m_Curve As Double
     Private HasChanged As Boolean
     Public IsImage As Boolean = False
     Public ReadOnly Property VignetteImage() As PixelMap
@@ -70,33 +69,30 @@ Public Class clsVignette
     End Property
     Public Property Curve() As Double
         Get
-            Return m_Curved
+            Return m_Curve
         End Get
         Set(ByVal value As Double)
             HasChanged = True
-            m_Curved = value
+            m_Curve = value
         End Set
     End Property
     Public Property Thickness() As Double
         Get
-            Return m_vThickness
+            Return m_Thickness
         End Get
         Set(ByVal value As Double)
             HasChanged = True
-            m_vThickness = value
+            m_Thickness = value
         End Set
     End Property
-    Public Function GetCorner(ByVal RadialWidth As Integer, ByVal RadialHeight As Integer, ByVal VignetteWidth As Integer, ByRef m_VignetteColor As Color, ByRef FinishOpacity As Integer) As Bitmap
+    Public Function GetCorner(ByVal RadialWidth As Integer, ByVal RadialHeight As Integer, ByVal FadeWidth As Integer, ByRef CornerColor As Color, ByRef FinishOpacity As Integer) As Bitmap
         Dim m_FillPen As Pen
         Dim Yset() As Integer
-        Dim m_Width, m_Height As Integer
 
-        m_FillPen = New Pen(m_VignetteColor)
+        m_FillPen = New Pen(CornerColor)
 
-        m_Width = RadialWidth
-        m_Height = RadialHeight
-        ReDim Yset(0 To m_Width - 1)
-        GetCorner = New Bitmap(m_Width, m_Height, PixelFormat.Format32bppArgb)
+        ReDim Yset(0 To RadialWidth - 1)
+        GetCorner = New Bitmap(RadialWidth, RadialHeight, PixelFormat.Format32bppArgb)
         Dim m_PixelMap As PixelMap
         Dim m_NewColor As Color
         Dim m_VignetteGraphics As Graphics
@@ -106,13 +102,13 @@ Public Class clsVignette
         m_VignetteGraphics.SmoothingMode = SmoothingMode.None
         Dim TopX As Double
         Dim xx, yy As Integer
-        For xx = 0 To m_Width - 1 Step 1
+        For xx = 0 To RadialWidth - 1 Step 1
             ' Solid fill above the curve marks the area outside the rounded corner. Yset records
             ' how deep each column is filled.
-            yy = GetYvalue(xx, m_Width - 1, 0, m_Height - 1)
+            yy = GetYvalue(xx, RadialWidth - 1, 0, RadialHeight - 1)
             Yset(xx) = yy
             If yy = 0 Then
-                GetCorner.SetPixel(xx, 0, m_VignetteColor)
+                GetCorner.SetPixel(xx, 0, CornerColor)
             Else
                 m_VignetteGraphics.DrawLine(m_FillPen, xx, 0, xx, yy)
             End If
@@ -121,15 +117,15 @@ Public Class clsVignette
         m_PixelMap.PixelAccessEnabled = True
 
         For m_Opac As Integer = 255 To FinishOpacity Step -1
-            m_NewColor = Color.FromArgb(m_Opac, m_VignetteColor.R, m_VignetteColor.G, m_VignetteColor.B)
+            m_NewColor = Color.FromArgb(m_Opac, CornerColor.R, CornerColor.G, CornerColor.B)
             m_FillPen.Color = m_NewColor
-            ' TopX runs from 0 at full opacity to VignetteWidth at FinishOpacity, so each step
-            ' moves the curve inward as it fades. E.g. VignetteWidth 60, FinishOpacity 0, alpha
+            ' TopX runs from 0 at full opacity to FadeWidth at FinishOpacity, so each step
+            ' moves the curve inward as it fades. E.g. FadeWidth 60, FinishOpacity 0, alpha
             ' 128: TopX = 60 - (128 / 255) * 60, about 29.9.
             ' A corner with no fade (FinishOpacity 255) takes the one step at TopX 0.
-            TopX = VignetteWidth - ((m_Opac - FinishOpacity) / Max(255 - FinishOpacity, 1)) * VignetteWidth
-            For xx = 0 To m_Width - 1 Step 1
-                yy = GetYvalue(xx, m_Width - TopX - 1, TopX - 0, m_Height - 1)
+            TopX = FadeWidth - ((m_Opac - FinishOpacity) / Max(255 - FinishOpacity, 1)) * FadeWidth
+            For xx = 0 To RadialWidth - 1 Step 1
+                yy = GetYvalue(xx, RadialWidth - TopX - 1, TopX - 0, RadialHeight - 1)
                 If xx < 0 Then
                     xx = 0
                 End If
@@ -138,11 +134,11 @@ Public Class clsVignette
                 If yy < 0 Then
                     yy = 0
                 End If
-                If xx > m_Width - 1 Then
-                    xx = m_Width - 1
+                If xx > RadialWidth - 1 Then
+                    xx = RadialWidth - 1
                 End If
-                If yy > m_Height - 1 Then
-                    yy = m_Height - 1
+                If yy > RadialHeight - 1 Then
+                    yy = RadialHeight - 1
                 End If
                 ' Only rows below what is already filled are painted. Each pixel keeps the most
                 ' opaque colour that reached it first, and the solid fill from the first pass
@@ -166,7 +162,7 @@ Public Class clsVignette
     ''' range 0 to 100: 1 - sqrt(1 - 0.36) = 0.2, so 20. A zero or negative MaxX gives MinY.
     ''' </summary>
     Private Function GetYvalue(ByRef CurrX As Double, ByRef MaxX As Double, ByRef MinY As Double, ByRef MaxY As Double) As Integer
-        Dim m_PercX As Double = CDbl(If(CurrX = 0 Or MaxX = 0, 0, CurrX / MaxX))
+        Dim m_PercX As Double = If(CurrX = 0 Or MaxX = 0, 0, CurrX / MaxX)
         If m_PercX <= 0 Then
             m_PercX = 0
         End If
@@ -180,21 +176,21 @@ Public Class clsVignette
         Return CInt(((ToNum - FromNum) * Perc) + FromNum)
     End Function
 
-    Public Function GetSquareVignette(ByVal m_VignetteWidth As Integer, ByVal m_VignetteHeight As Integer, ByVal VignetteWidth As Integer, ByVal m_VignetteColor As Color) As Bitmap
-        Dim m_FillPen As Pen = New Pen(m_VignetteColor)
+    Public Function GetSquareVignette(ByVal SquareWidth As Integer, ByVal SquareHeight As Integer, ByVal FadeWidth As Integer, ByVal RingColor As Color) As Bitmap
+        Dim m_FillPen As Pen = New Pen(RingColor)
 
-        GetSquareVignette = New Bitmap(m_VignetteWidth, m_VignetteHeight, PixelFormat.Format32bppArgb)
+        GetSquareVignette = New Bitmap(SquareWidth, SquareHeight, PixelFormat.Format32bppArgb)
         Dim m_VignetteGraphics As Graphics
         m_VignetteGraphics = Graphics.FromImage(GetSquareVignette)
         m_VignetteGraphics.InterpolationMode = InterpolationMode.Low
         m_VignetteGraphics.SmoothingMode = SmoothingMode.None
         Dim TopX As Integer
-        ' Alpha drops by 255 / VignetteWidth per ring, so 3 rings give 255, 170, 85. Inside the
+        ' Alpha drops by 255 / FadeWidth per ring, so 3 rings give 255, 170, 85. Inside the
         ' rings the bitmap stays transparent.
-        Dim GradDiv As Double = 255 / VignetteWidth
-        For TopX = 0 To VignetteWidth - 1
+        Dim GradDiv As Double = 255 / FadeWidth
+        For TopX = 0 To FadeWidth - 1
             m_FillPen.Color = Color.FromArgb(255 - TopX * GradDiv,
-                                             m_VignetteColor.R, m_VignetteColor.G, m_VignetteColor.B)
+                                             RingColor.R, RingColor.G, RingColor.B)
             ' DrawRectangle covers width + 1 pixels, hence the -1, so ring 0 lies on the bitmap
             ' edge.
             m_VignetteGraphics.DrawRectangle(m_FillPen, TopX, TopX, _
@@ -218,12 +214,12 @@ Public Class clsVignette
         Dim m_HeightLine As Integer
         Dim m_CornerAlpha As Integer
         If m_VignetteWidth > m_VignetteHeight Then
-            m_WidthLine = CInt(m_vThickness * Floor(m_VignetteHeight / 2))
+            m_WidthLine = CInt(m_Thickness * Floor(m_VignetteHeight / 2))
             ' At least 3 pixels, which also keeps GradDiv from dividing by zero.
             If m_WidthLine < 3 Then
                 m_WidthLine = 3
             End If
-            m_VignetteApex = CInt(m_Curved * Floor(m_VignetteWidth / 2))
+            m_VignetteApex = CInt(m_Curve * Floor(m_VignetteWidth / 2))
             m_VignetteDepth = m_VignetteApex
             If m_VignetteDepth > Floor(m_VignetteHeight / 2) Then
                 m_VignetteDepth = CInt(Floor(m_VignetteHeight / 2))
@@ -232,11 +228,11 @@ Public Class clsVignette
             ' The corner fade cannot be wider than the corner itself.
             m_HeightLine = CInt(IIf(m_WidthLine > m_VignetteDepth, m_VignetteDepth, m_WidthLine))
         Else
-            m_WidthLine = CInt(m_vThickness * Floor(m_VignetteWidth / 2))
+            m_WidthLine = CInt(m_Thickness * Floor(m_VignetteWidth / 2))
             If m_WidthLine < 3 Then
                 m_WidthLine = 3
             End If
-            m_VignetteDepth = CInt(m_Curved * Floor(m_VignetteHeight / 2))
+            m_VignetteDepth = CInt(m_Curve * Floor(m_VignetteHeight / 2))
             m_VignetteApex = m_VignetteDepth
             If m_VignetteApex > Floor(m_VignetteWidth / 2) Then
                 m_VignetteApex = CInt(Floor(m_VignetteWidth / 2))
@@ -244,7 +240,7 @@ Public Class clsVignette
             m_HeightLine = CInt(IIf(m_WidthLine > m_VignetteApex, m_VignetteApex, m_WidthLine))
         End If
 
-        If m_Curved = 0 Then
+        If m_Curve = 0 Then
             m_VignetteSquare = GetSquareVignette(m_VignetteWidth, m_VignetteHeight, m_WidthLine, m_VignetteColor)
         Else
             ' Keep the corner bitmap at least 3x3 when Curve is very small.
@@ -270,24 +266,24 @@ Public Class clsVignette
             Else
                 m_CornerAlpha = 0
             End If
-            m_Corner = GetCorner(CInt(m_VignetteApex), CInt(m_VignetteDepth), CInt(m_HeightLine), m_VignetteColor, m_CornerAlpha)
+            m_Corner = GetCorner(m_VignetteApex, m_VignetteDepth, m_HeightLine, m_VignetteColor, m_CornerAlpha)
 
             ' The corner is built for the top-right. Each flip adds to the last, so the order
             ' top-right, top-left, bottom-left, bottom-right must be kept.
-            m_VignetteGraphics.SetClip(New Rectangle(CInt(m_VignetteSquare.Width - m_Corner.Width), 0, m_Corner.Width, m_Corner.Height))
-            m_VignetteGraphics.DrawImage(m_Corner, CInt(m_VignetteSquare.Width - m_Corner.Width), 0)
+            m_VignetteGraphics.SetClip(New Rectangle(m_VignetteSquare.Width - m_Corner.Width, 0, m_Corner.Width, m_Corner.Height))
+            m_VignetteGraphics.DrawImage(m_Corner, m_VignetteSquare.Width - m_Corner.Width, 0)
             m_Corner = CType(m_Corner.Clone, Bitmap)
             m_Corner.RotateFlip(RotateFlipType.RotateNoneFlipX)
             m_VignetteGraphics.SetClip(New Rectangle(0, 0, m_Corner.Width, m_Corner.Height))
             m_VignetteGraphics.DrawImage(m_Corner, 0, 0)
             m_Corner = CType(m_Corner.Clone, Bitmap)
             m_Corner.RotateFlip(RotateFlipType.RotateNoneFlipY)
-            m_VignetteGraphics.SetClip(New Rectangle(0, CInt(m_VignetteSquare.Height - m_Corner.Height), m_Corner.Width, m_Corner.Height))
-            m_VignetteGraphics.DrawImage(m_Corner, 0, CInt(m_VignetteSquare.Height - m_Corner.Height))
+            m_VignetteGraphics.SetClip(New Rectangle(0, m_VignetteSquare.Height - m_Corner.Height, m_Corner.Width, m_Corner.Height))
+            m_VignetteGraphics.DrawImage(m_Corner, 0, m_VignetteSquare.Height - m_Corner.Height)
             m_Corner = CType(m_Corner.Clone, Bitmap)
             m_Corner.RotateFlip(RotateFlipType.RotateNoneFlipX)
-            m_VignetteGraphics.SetClip(New Rectangle(CInt(m_VignetteSquare.Width - m_Corner.Width), CInt(m_VignetteSquare.Height - m_Corner.Height), m_Corner.Width, m_Corner.Height))
-            m_VignetteGraphics.DrawImage(m_Corner, CInt(m_VignetteSquare.Width - m_Corner.Width), CInt(m_VignetteSquare.Height - m_Corner.Height))
+            m_VignetteGraphics.SetClip(New Rectangle(m_VignetteSquare.Width - m_Corner.Width, m_VignetteSquare.Height - m_Corner.Height, m_Corner.Width, m_Corner.Height))
+            m_VignetteGraphics.DrawImage(m_Corner, m_VignetteSquare.Width - m_Corner.Width, m_VignetteSquare.Height - m_Corner.Height)
             m_VignetteGraphics.Dispose()
             m_Corner.Dispose()
         End If
