@@ -331,11 +331,11 @@ Public Class ImageViewer
     Public Sub RefreshBorder()
         If Border_IsImage = True Then
             If m_MasterImage.Bitmap Is Nothing = False Then
-                Dim tmpImage As PixelMap
-                tmpImage = Border_Image.GetBorderImage(OverallImageWidth, _
+                Dim tempImage As PixelMap
+                tempImage = Border_Image.GetBorderImage(OverallImageWidth, _
                 OverallImageHeight, Border_AlignPrefix)
-                Panel1.BackgroundImage = tmpImage.Bitmap
-                Vignette.VignetteBacklay = tmpImage.Extract(BorderPixels, BorderPixels, _
+                Panel1.BackgroundImage = tempImage.Bitmap
+                Vignette.VignetteBacklay = tempImage.Extract(BorderPixels, BorderPixels, _
                     DisplayWidth, DisplayHeight)
             End If
         Else

@@ -626,7 +626,7 @@ Public Class PixelMap
     Public Sub Cartoon(ByVal xCartoonColorDepth As Integer, ByVal xCartoonVariation As Double, ByVal xBrightness As Double, ByVal xContrast As Double)
         Dim iColor As Integer
 
-        Dim TMP As Integer
+        Dim BandStart As Integer
         Dim Ratio As Double
         Dim ColorPointerList(765) As Integer
         Dim ColorInterval As Double
@@ -646,17 +646,17 @@ Public Class PixelMap
 
         ' A completed For loop leaves its counter one past the limit, so this is the first sum not
         ' yet assigned.
-        TMP = iReg
+        BandStart = iReg
 
-        While TMP + ColorInterval <= 765
-            iColor = TMP
-            For iReg = TMP To TMP + ColorInterval
+        While BandStart + ColorInterval <= 765
+            iColor = BandStart
+            For iReg = BandStart To BandStart + ColorInterval
                 ColorPointerList(iReg) = iColor
             Next
-            TMP = iReg
+            BandStart = iReg
         End While
 
-        For iReg = TMP To 765
+        For iReg = BandStart To 765
             ColorPointerList(iReg) = 765
         Next
 
